@@ -21,12 +21,13 @@ Public Class Form1
             Do While line IsNot Nothing
 
                 Console.WriteLine(line)
-                line = fileReader.ReadLine()
                 If (line = "") Then
                 Else
                     ListBox1.Items.Add(line)
                 End If
+                line = fileReader.ReadLine()
             Loop
+            fileReader.Close()
         Else
             MsgBox("Не е намерен файла: C:\Temp\OCR_process.ini")
             Me.Close()
@@ -45,12 +46,13 @@ Public Class Form1
             Do While line IsNot Nothing
 
                 Console.WriteLine(line)
-                line = fileReader.ReadLine()
                 If (line = "") Then
                 Else
                     ListBox2.Items.Add(line)
                 End If
+                line = fileReader.ReadLine()
             Loop
+            fileReader.Close()
         Else
             MsgBox("Не е намерен файла: C:\Temp\OCR_processs.ini")
             Me.Close()
@@ -78,6 +80,7 @@ Public Class Form1
             Timer1.Stop()
             get_info()
             get_infoS()
+            If Me.IsDisposed Then Exit Sub
 
             kill_proces()
             Thread.Sleep(5000)

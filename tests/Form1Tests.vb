@@ -47,8 +47,8 @@ Public Class Form1Tests
         File.WriteAllText(program, "#!/bin/sh" & vbLf & "touch started" & vbLf)
         Process.Start("chmod", "+x " & program).WaitForExit()
         Dim running = Process.Start(Path.Combine(Folder, name), "60")
-        File.WriteAllText("C:\Temp\OCR_process.ini", "[OCR]" & vbLf & name & vbLf & vbLf)
-        File.WriteAllText("C:\Temp\OCR_processs.ini", "[OCR]" & vbLf & program & vbLf)
+        File.WriteAllText("C:\Temp\OCR_process.ini", name & vbLf & vbLf)
+        File.WriteAllText("C:\Temp\OCR_processs.ini", program & vbLf)
         File.WriteAllText("C:\Temp\reboot.ini", "")
         Global.OCR_kill.My.Settings.k = ""  ' as README's start sets it under Mono
         Using form As New Form1()
@@ -65,7 +65,7 @@ Public Class Form1Tests
 
     <Fact>
     Public Sub MissingList_ShowsMessageAndCloses()
-        File.WriteAllText("C:\Temp\OCR_processs.ini", "[OCR]" & vbLf)
+        File.WriteAllText("C:\Temp\OCR_processs.ini", "")
         File.WriteAllText("C:\Temp\reboot.ini", "")
         Dim shown As New List(Of String)
         Using closer As New Timer With {.Interval = 100}, form As New Form1()
